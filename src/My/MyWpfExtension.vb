@@ -76,12 +76,10 @@ Namespace My
         ''' </summary>
         <Global.System.Diagnostics.CodeAnalysis.SuppressMessageAttribute("Microsoft.Performance", "CA1811:AvoidUncalledPrivateCode")> _
         <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Never)> _
-        <Global.Microsoft.VisualBasic.MyGroupCollection("System.Windows.Window", "Create__Instance__", "Dispose__Instance__", "My.MyWpfExtenstionModule.Windows")> _
         Friend NotInheritable Class MyWindows
 
             ''' <summary>
-            ''' The name and generic signature must stay as they are, because the MyGroupCollection
-            ''' attribute on MyWindows names this method as the factory for every window property.
+            ''' The factory that every window property below calls.
             ''' </summary>
             <Global.System.Diagnostics.DebuggerHidden()> _
             Private Shared Function Create__Instance__(Of T As {New, Global.System.Windows.Window})(ByVal instance As T) As T
@@ -110,7 +108,7 @@ Namespace My
             End Function
 
             ''' <summary>
-            ''' Named as the disposer in the MyGroupCollection attribute. It only drops the
+            ''' The disposer that every window setter below calls. It only drops the
             ''' reference; the window itself is not closed.
             ''' </summary>
             <Global.System.Diagnostics.DebuggerHidden()> _

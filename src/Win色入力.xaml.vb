@@ -133,6 +133,7 @@ Public Class Win色入力
         wheel増減(e.Delta, slider色相)
     End Sub
     Private Sub 色相Wheel(ByVal e As Input.MouseWheelEventArgs)
+        wheel増減(e.Delta, slider色相)
     End Sub
     Private Sub slider彩度_MouseWheel(sender As Object, e As Input.MouseWheelEventArgs) Handles slider彩度.MouseWheel
         wheel増減(e.Delta, slider彩度)

@@ -132,7 +132,7 @@ Public Class Win設定年間
     End Sub
 
     ''' <summary>
-    ''' Runs on every key release, so typing "180" saves and redraws for 1, 18 and 180 in turn.
+    ''' Runs on every key release, so typing "10" saves and redraws for 1 and 10 in turn.
     ''' </summary>
     Private Sub comboBox開始角_KeyUp(sender As Object, e As KeyEventArgs) Handles comboBox開始角.KeyUp
         開始角set()
@@ -141,8 +141,8 @@ Public Class Win設定年間
     Private Sub 開始角set()
         Select Case 種別
             Case "年周"
-                ' Val reads only the leading number: "90度" gives 90, while empty or non-numeric
-                ' text gives 0.
+                ' In clock hours, as MainWindow reads it. Val reads only the leading number: "9時"
+                ' gives 9, while empty or non-numeric text gives 0.
                 My.Settings.年周開始角 = Val(comboBox開始角.Text)
                 MainWindow.年周回点の位置指定()
             Case "年齢"

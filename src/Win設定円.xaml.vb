@@ -17,7 +17,7 @@ Public Class Win設定円
     Private WinFontIsOpen As Boolean = False
     ''' <summary>
     ''' Slider values set here are clamped to the XAML ranges: position 0–2, size 1–100, opacity
-    ''' 0–100, offset −1 to 1.
+    ''' 0–1, offset −1 to 1.
     ''' </summary>
     Private Sub Win設定円_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
         '設定読み込み
