@@ -25,7 +25,7 @@ Public Class Win日付表示設定
                 .WindowStartupLocation = System.Windows.WindowStartupLocation.Manual
                 .Left = Me.Left + Me.Width
                 .Top = Me.Top
-
+                .初期fontName = textBlockフォント名.Text
                 .Title = "日付 Font設定"
                 .Owner = Me
                 .CallBackSub = AddressOf フォント変更
