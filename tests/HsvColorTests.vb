@@ -4,7 +4,7 @@ Imports Xunit
 Public Class HsvColorTests
     <Fact>
     Public Sub 色からHSVそして同じ色()
-        For Each c In {Color.FromArgb(255, 0, 0), Color.FromArgb(128, 128, 128), Color.FromArgb(51, 102, 204), Color.FromArgb(200, 30, 120)}
+        For Each c In {Color.FromArgb(255, 0, 0), Color.FromArgb(128, 128, 128), Color.FromArgb(150, 200, 40), Color.FromArgb(51, 102, 204), Color.FromArgb(120, 40, 200), Color.FromArgb(200, 30, 120)}
             Dim hsv = FromRgb(c)
             Assert.InRange(hsv.H, 0, 360)
             Assert.Equal(c.ToArgb, ToRgb(hsv).ToArgb)
