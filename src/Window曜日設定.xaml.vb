@@ -39,7 +39,7 @@ Public Class Window曜日設定
     ''' 0 Sunday … 6 Saturday, as DayOfWeek
     ''' </summary>
     Private Function 選択曜日() As Integer
-        Return Math.Max(comboBox曜日.SelectedIndex, 0)
+        Return comboBox曜日.SelectedIndex
     End Function
 
     Private Sub 曜日表示()
