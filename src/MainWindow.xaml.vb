@@ -189,8 +189,8 @@ Partial Public Class MainWindow
         Padding設定(時text, My.Settings.時縦調整)
     End Sub
     Private Sub Padding設定(tb As TextBlock, 調整 As Double)
-        ' Example: 調整 0.1 on a block 20 high pads 2 from the top.
-        tb.Padding = New Thickness(0, tb.Height * 調整, 0, 0)
+        ' Example: 調整 0.1 on a block 20 high moves it 2 down, and -0.1 moves it 2 up.
+        tb.Margin = New Thickness(0, tb.Height * 調整, 0, 0)
     End Sub
 
     Private Sub Font設定(tb As TextBlock, fontName As String)
@@ -437,7 +437,7 @@ Partial Public Class MainWindow
             Return
         End If
         現在時間 = Date.Now
-        If My.Settings.v秒 = False Then
+        If My.Settings.v秒 = False AndAlso Not 時刻を秒で更新すべし Then
             Timer_Interval分に変更()
         End If
         位置更新()
@@ -445,9 +445,9 @@ Partial Public Class MainWindow
     End Sub
 
     ''' <summary>
-    ''' With seconds hidden, the first tick at second 0 switches to one-minute ticks, which then
-    ''' stay on minute boundaries. Only a 1 s interval is switched, so debug intervals are left
-    ''' alone. TimerStart sets 1 s again.
+    ''' With seconds hidden and none in the time format, the first tick at second 0 switches to
+    ''' one-minute ticks, which then stay on minute boundaries. Only a 1 s interval is switched, so
+    ''' debug intervals are left alone. TimerStart sets 1 s again.
     ''' </summary>
     Private Sub Timer_Interval分に変更()
         If 現在時間.Second = 0 Then
@@ -600,11 +600,11 @@ Partial Public Class MainWindow
         Canvas.SetTop(太陽, pos.Y)
 
         Dim tC As Color
-        ' Red from sunrise up to sunset, yellow otherwise.
+        ' 太陽色 from sunrise up to sunset, 月色 otherwise.
         If (現在時間 >= 日出日没.日出) And (現在時間 < 日出日没.日没) Then
-            tC = Colors.Red
+            tC = StringToColor(My.Settings.太陽色)
         Else
-            tC = Colors.Yellow
+            tC = StringToColor(My.Settings.月色)
         End If
         太陽色.Color = tC
 
@@ -740,6 +740,11 @@ Partial Public Class MainWindow
         日付text.Height = 係数 * My.Settings.日付FontSize * 1.5
         日付text.FontSize = 係数 * My.Settings.日付FontSize
         時刻text.FontSize = 係数 * My.Settings.時刻fontSize
+        ' No setting places the time, so it is centred on the dial.
+        Canvas.SetLeft(時刻text, 0)
+        時刻text.Width = _基本直径
+        時刻text.Height = 係数 * My.Settings.時刻fontSize * 1.5
+        Canvas.SetTop(時刻text, (_基本直径 - 時刻text.Height) / 2)
 
         Canvas.SetLeft(祝日text, 0)
         Canvas.SetTop(祝日text, 係数 * My.Settings.祝日位置率)
@@ -782,8 +787,8 @@ Partial Public Class MainWindow
         年齢.Height = 年齢.Width
 
         目盛変更()
-        ' Padding is a fraction of the text height, so it must follow the sizes set above. 表示リセット
-        ' then repositions the markers using the new widths.
+        ' The vertical offset is a fraction of the text height, so it must follow the sizes set
+        ' above. 表示リセット then repositions the markers using the new widths.
         Padding設定()
         表示リセット()
 

@@ -382,6 +382,7 @@ Module Module日出と日没を計算
             sb.Append("●日の入り" & vbTab & 日没.ToString(fmt) & vbCrLf)
             sb.Append("市民薄明終わり" & vbTab & 市民薄明終わり.ToString(fmt) & vbCrLf)
             sb.Append("航海薄明終わり" & vbTab & 航海薄明終わり.ToString(fmt) & vbCrLf)
+            sb.Append("天文薄明終わり" & vbTab & 天文薄明終わり.ToString(fmt) & vbCrLf)
             sb.Append(vbCrLf)
             ' Values are floored to whole degrees, e.g. 119.8 shows as 119.
             sb.Append("日出方位" & vbTab & Math.Floor(日出方位) & "度" & vbCrLf)

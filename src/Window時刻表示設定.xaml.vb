@@ -21,9 +21,9 @@ Public Class Window時刻表示設定
 	End Sub
 
 	Private Sub Window時刻表示設定_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+		comboBox時刻書式.Text = My.Settings.時刻書式
 		radioButton24.IsChecked = My.Settings.時刻書式.Contains("H")
 		radioButton12.IsChecked = Not radioButton24.IsChecked
-		comboBox時刻書式.Text = My.Settings.時刻書式
 		sliderFontSize.Value = My.Settings.時刻fontSize
 		textBlockフォント名.Text = My.Settings.時刻font
 		colorBorder.Background = New SolidColorBrush(StringToColor(My.Settings.時刻色))

@@ -58,6 +58,7 @@ Public Class Win年齢
       ' The lunar month does not depend on the birthday.
       If comboBox種別.Text = "月齢" Then
         comboBox種別.Text = "84年"               ''月齢なら84年にしておく
+        種別set()
       End If
       MainWindow.年齢の位置指定()
       年齢計算(Now)

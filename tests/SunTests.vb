@@ -13,6 +13,7 @@ Public Class SunTests
         Assert.InRange((r.日没 - #2024/06/21 19:00#).TotalMinutes, -1, 1)
         Assert.True(r.市民薄明始まり < r.日出 And r.日没 < r.市民薄明終わり)
         Assert.Contains("●日の出　" & vbTab & r.日出.ToString("HH:mm") & vbCrLf, r.Get結果())
+        Assert.Contains("天文薄明終わり" & vbTab & r.天文薄明終わり.ToString("HH:mm") & vbCrLf, r.Get結果())
     End Sub
 
     <Fact>
