@@ -8,7 +8,7 @@ Public Class Window日の出と日の入りの計算
 
     Private Sub Window日の出と日の入りの計算_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         地点情報tbl = DataSet1.DataTable地点情報
-        ' The date must be set before FromSettings, because 計算 reads SelectedDate.Value.
+        ' The date must be set before FromSettings, because 計算 calculates nothing without it.
         DatePicker日付.SelectedDate = Now             '表示日付を設定
         位置データ読み込み()
         FromSettings()
@@ -57,6 +57,8 @@ Public Class Window日の出と日の入りの計算
     End Sub
 
     Private Sub 計算()
+        ' A cleared or unreadable date field has no date, so nothing is calculated.
+        If Not DatePicker日付.SelectedDate.HasValue Then Exit Sub
         Dim d As Date = DatePicker日付.SelectedDate.Value
         Dim 緯度 As Double = Val(textBox緯度.Text)
         Dim 経度 As Double = Val(textBox経度.Text)
@@ -153,6 +155,7 @@ Public Class Window日の出と日の入りの計算
         builder.Append(種別 & vbCrLf)
 
         Dim r As New Module日出と日没を計算.日出日没計算
+        If Not DatePicker日付.SelectedDate.HasValue Then Exit Sub
         Dim d As Date = DatePicker日付.SelectedDate.Value
         Dim dateEnd As Date = d.AddYears(1)
         Select Case 期間
@@ -258,6 +261,7 @@ Public Class Window日の出と日の入りの計算
     End Sub
 
     Private Sub button翌日_Click(sender As Object, e As RoutedEventArgs) Handles button翌日.Click
+        If Not DatePicker日付.SelectedDate.HasValue Then Exit Sub
         Dim d As Date = DatePicker日付.SelectedDate.Value
         DatePicker日付.SelectedDate = d.AddDays(1)
         計算()

@@ -50,7 +50,8 @@ Public Class Window祝日リスト
 	Private Sub 祝日リスト設定()
 		Dim 行 As String
 		Dim 年 As Integer = CInt(Val(TextBox年.Text))
-		If 年 < 1900 Then Exit Sub
+		' 9999 is left out too: its last day has no next day for Date, so the year cannot be built.
+		If 年 < 1900 Or 年 > 9998 Then Exit Sub
 		Dim 年頭 As New DateTime(年, 1, 1)
 		Dim 年末 As New DateTime(年, 12, 31)
 		Dim 和暦 As String = ToString和暦(年頭, "")

@@ -53,7 +53,8 @@ Public Class Win年齢
 #Region "年齢計算"
 
   Private Sub 誕生日_SelectedDateChanged(sender As Object, e As SelectionChangedEventArgs) Handles 誕生日.SelectedDateChanged
-    If Me.IsLoaded Then
+    ' A cleared date field has no date, so nothing is saved or recalculated until one is chosen.
+    If Me.IsLoaded And 誕生日.SelectedDate.HasValue Then
       My.Settings.誕生日 = 誕生日.SelectedDate.Value
       ' The lunar month does not depend on the birthday.
       If comboBox種別.Text = "月齢" Then
@@ -66,7 +67,7 @@ Public Class Win年齢
   End Sub
 
   Public Sub 年齢計算(現在 As Date)
-    If Me.IsLoaded Then
+    If Me.IsLoaded And 誕生日.SelectedDate.HasValue Then
       Dim 年齢 As Double
       年齢 = 年齢計算(現在, 誕生日.SelectedDate.Value)
       textBlock年齢.Text = 年齢.ToString("0.000")

@@ -154,8 +154,9 @@ Public Class Win設定円
                 My.Settings.時円字色 = 選択色.ToString
             Case "太陽"
                 My.Settings.太陽色 = 選択色.ToString
-                ' The sun case updates the main window's brush directly and returns before 色設定.
-                MainWindow.太陽色.Color = StringToColor(My.Settings.太陽色)
+                ' The sun case redraws the main window, which gives the sun 太陽色 by day and 月色
+                ' by night, and returns before 色設定.
+                MainWindow.表示リセット()
                 Exit Sub
         End Select
         MainWindow.色設定()
@@ -191,9 +192,9 @@ Public Class Win設定円
                 My.Settings.時円周色 = 選択色.ToString
             Case "太陽"
                 My.Settings.月色 = 選択色.ToString
-                ' Like the text colour handler, the sun case writes the brush and returns without
-                ' calling 色設定.
-                MainWindow.太陽色.Color = StringToColor(My.Settings.月色)
+                ' Like the text colour handler, the sun case redraws and returns without calling
+                ' 色設定.
+                MainWindow.表示リセット()
                 Exit Sub
         End Select
         MainWindow.色設定()

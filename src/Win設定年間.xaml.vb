@@ -33,7 +33,7 @@ Public Class Win設定年間
                 label_元旦位置.Content = "生誕位置"
                 comboBox開始角.Text = My.Settings.年齢開始角
             Case "目盛"
-                Me.Title = "年周回円設定"
+                Me.Title = "目盛設定"
                 slider位置指定.Value = My.Settings.目盛位置
                 slider濃度.Value = My.Settings.目盛濃度
                 slider大きさ.Value = My.Settings.目盛直径

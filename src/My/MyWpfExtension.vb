@@ -99,9 +99,14 @@ Namespace My
                         s_WindowBeingCreated = New Global.System.Collections.Hashtable()
                     End If
                     ' Hashtable.Add would throw on a duplicate key, but the ContainsKey check
-                    ' above rules that out.
+                    ' above rules that out. The entry is removed once the constructor returns, so
+                    ' a later get after the property was set to Nothing builds a new window.
                     s_WindowBeingCreated.Add(GetType(T), Nothing)
-                    Return New T()
+                    Try
+                        Return New T()
+                    Finally
+                        s_WindowBeingCreated.Remove(GetType(T))
+                    End Try
                 Else
                     Return instance
                 End If
