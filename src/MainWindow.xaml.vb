@@ -561,7 +561,7 @@ Partial Public Class MainWindow
     Private Sub 祝日設定()
         If My.Settings.v祝日 Then
             ' While the settings window is open, sample text is shown instead of the holiday name.
-            If Window設定isOpend Then
+            If Window設定isOpen Then
                 祝日text.Text = "祝日の設定例"
             Else
                 祝日text.Text = 祝日.Get祭日名(現在時間)
@@ -950,11 +950,11 @@ Partial Public Class MainWindow
         Open設定()
 
     End Sub
-    Public Window設定isOpend As Boolean = False
+    Public Window設定isOpen As Boolean = False
     Private Sub Open設定()
-        If Window設定isOpend = False Then
+        If Window設定isOpen = False Then
             Window設定 = New Window設定
-            Window設定isOpend = True
+            Window設定isOpen = True
         End If
         '関連windowは常に前面に
         Window設定の位置指定()
@@ -969,7 +969,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub MainWindow_LocationChanged(sender As Object, e As EventArgs) Handles Me.LocationChanged   ' windowの移動
-        If Window設定isOpend Then
+        If Window設定isOpen Then
             Window設定の位置指定()
             Return
         End If

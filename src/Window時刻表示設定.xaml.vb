@@ -91,14 +91,14 @@ Public Class Window時刻表示設定
 	End Sub
 
 	Private Sub comboBox時刻書式_MouseLeave(sender As Object, e As MouseEventArgs) Handles comboBox時刻書式.MouseLeave
-		FontSezieSet()
+		FontSizeSet()
 	End Sub
 
 #End Region
 
 #Region "色設定"
 
-	Private Sub FontSezieSet()
+	Private Sub FontSizeSet()
 		Dim num As Double = sliderFontSize.Value
 
 		num = Math.Max(8, num)
@@ -136,7 +136,7 @@ Public Class Window時刻表示設定
 
 	Private Sub sliderFontSize_ValueChanged(sender As Object, e As RoutedPropertyChangedEventArgs(Of Double)) Handles sliderFontSize.ValueChanged
 		If IsLoaded Then
-			FontSezieSet()
+			FontSizeSet()
 		End If
 	End Sub
 

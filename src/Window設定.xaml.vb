@@ -39,7 +39,7 @@ Partial Public Class Window設定
     End Sub
     Private Sub Window設定_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         ' The flag is cleared so MainWindow can open this window again.
-        MainWindow.Window設定isOpend = False
+        MainWindow.Window設定isOpen = False
         変更時()
     End Sub
     ''' <summary>
@@ -72,12 +72,12 @@ Partial Public Class Window設定
         My.Settings.v曜日 = checkBox曜日.IsChecked
         変更時()
     End Sub
-    Private Sub checkBox年間_Clickd(sender As Object, e As RoutedEventArgs) Handles checkBox年間.Click
+    Private Sub checkBox年間_Click(sender As Object, e As RoutedEventArgs) Handles checkBox年間.Click
         ボタン表示(button年間, checkBox年間)
         My.Settings.v年間 = checkBox年間.IsChecked
         変更時()
     End Sub
-    Private Sub checkBox年齢_Clickd(sender As Object, e As RoutedEventArgs) Handles checkBox年齢.Click
+    Private Sub checkBox年齢_Click(sender As Object, e As RoutedEventArgs) Handles checkBox年齢.Click
         ボタン表示(button年齢, checkBox年齢)
         My.Settings.v年齢 = checkBox年齢.IsChecked
         変更時()

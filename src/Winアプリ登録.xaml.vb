@@ -15,15 +15,15 @@ Public Class Winアプリ登録
     End Sub
 
     Private Sub comboSet()
-        Dim direcreName As String = My.Application.Info.DirectoryPath
+        Dim directoryName As String = My.Application.Info.DirectoryPath
 
         Dim s As String = My.Application.Info.AssemblyName & ".exe"
         ' Mid is 1-based and this also skips the separator. With "C:\App" (6), 8 turns
         ' "C:\App\x.exe" into "x.exe".
-        Dim l As Integer = Len(direcreName) + 2
+        Dim l As Integer = Len(directoryName) + 2
         With comboBox
             .Items.Clear()
-            For Each f In IO.Directory.GetFiles(direcreName, "*.exe", IO.SearchOption.AllDirectories)
+            For Each f In IO.Directory.GetFiles(directoryName, "*.exe", IO.SearchOption.AllDirectories)
                 Dim fn As String = System.IO.Path.GetFileNameWithoutExtension(f)
                 ' Skips this program's own exe name in every subfolder.
                 If fn = My.Application.Info.AssemblyName Then
@@ -33,7 +33,7 @@ Public Class Winアプリ登録
             Next
 
             'アプリ登録に追加
-            For Each f In IO.Directory.GetFiles(direcreName & "\shortcut")
+            For Each f In IO.Directory.GetFiles(directoryName & "\shortcut")
                 .Items.Add(Mid(f, l))
             Next
         End With

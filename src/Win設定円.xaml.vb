@@ -28,7 +28,7 @@ Public Class Win設定円
                 slider文字濃度.Value = My.Settings.秒円字濃度
                 slider大きさ.Value = My.Settings.秒幅率
                 colorBorder.Background = New SolidColorBrush(StringToColor(My.Settings.秒円字色))
-                colorBorde円周色.Background = New SolidColorBrush(StringToColor(My.Settings.秒円周色))
+                colorBorder円周色.Background = New SolidColorBrush(StringToColor(My.Settings.秒円周色))
                 slider縦調整.Value = My.Settings.秒縦調整
                 textBlockフォント名.Text = My.Settings.秒font
             Case "分"
@@ -37,7 +37,7 @@ Public Class Win設定円
                 slider文字濃度.Value = My.Settings.分円字濃度
                 slider大きさ.Value = My.Settings.分幅率
                 colorBorder.Background = New SolidColorBrush(StringToColor(My.Settings.分円字色))
-                colorBorde円周色.Background = New SolidColorBrush(StringToColor(My.Settings.分円周色))
+                colorBorder円周色.Background = New SolidColorBrush(StringToColor(My.Settings.分円周色))
                 slider縦調整.Value = My.Settings.分縦調整
                 textBlockフォント名.Text = My.Settings.分font
             Case "時"
@@ -46,7 +46,7 @@ Public Class Win設定円
                 slider文字濃度.Value = My.Settings.時円字濃度
                 slider大きさ.Value = My.Settings.時幅率
                 colorBorder.Background = New SolidColorBrush(StringToColor(My.Settings.時円字色))
-                colorBorde円周色.Background = New SolidColorBrush(StringToColor(My.Settings.時円周色))
+                colorBorder円周色.Background = New SolidColorBrush(StringToColor(My.Settings.時円周色))
                 slider縦調整.Value = My.Settings.時縦調整
                 textBlockフォント名.Text = My.Settings.時font
             ' The sun dial has no text, so the font and vertical offset controls are hidden and
@@ -57,7 +57,7 @@ Public Class Win設定円
                 slider文字濃度.Value = My.Settings.太陽濃度
                 slider大きさ.Value = My.Settings.太陽幅率
                 colorBorder.Background = New SolidColorBrush(StringToColor(My.Settings.太陽色))
-                colorBorde円周色.Background = New SolidColorBrush(StringToColor(My.Settings.月色))
+                colorBorder円周色.Background = New SolidColorBrush(StringToColor(My.Settings.月色))
                 button文字色変更.Content = "太陽色"
                 button円周色変更.Content = "月色"
                 label_文字濃度.Content = "透明度"
@@ -182,7 +182,7 @@ Public Class Win設定円
         nWin色入力 = Nothing
     End Sub
     Public Sub 円周色変更処理(選択色 As Color)
-        colorBorde円周色.Background = New SolidColorBrush(選択色)
+        colorBorder円周色.Background = New SolidColorBrush(選択色)
         Select Case 種別
             Case "秒"
                 My.Settings.秒円周色 = 選択色.ToString
