@@ -18,7 +18,7 @@ Public Class Window加速検査指定
         停止()
     End Sub
 
-    Private Sub Window設定_Closed(sender As Object, e As EventArgs) Handles Me.Closed
+    Private Sub Window加速検査指定_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         My.Settings.Save()
         MW.Debug指令("終")
         MW.表示リセット()

@@ -6,7 +6,7 @@ Public Class Win日付表示設定
     Private WinFont As WinFont
     Private WinFontIsOpen As Boolean = False
 
-    Private Sub Window日付表示設定_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub Win日付表示設定_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         comboBox日付書式.Text = My.Settings.日付書式
         sliderFontSize.Value = My.Settings.日付FontSize
         textBlockフォント名.Text = My.Settings.日付font

@@ -121,7 +121,7 @@ Public Class Win設定円
             MainWindow.Sizeを変更する()
         End If
     End Sub
-    Private Sub button色変更_Click9(sender As Object, e As RoutedEventArgs) Handles button文字色変更.Click
+    Private Sub button文字色変更_Click(sender As Object, e As RoutedEventArgs) Handles button文字色変更.Click
         Dim nWin色入力 As New Win色入力
         Dim buttonName As String = 種別 + "円 文字色"
         Select Case 種別

@@ -63,7 +63,7 @@ Public Class Win設定年間
         End Select
     End Sub
 
-    Private Sub slider文字濃度_ValueChanged(sender As Object, e As RoutedPropertyChangedEventArgs(Of Double)) Handles slider濃度.ValueChanged
+    Private Sub slider濃度_ValueChanged(sender As Object, e As RoutedPropertyChangedEventArgs(Of Double)) Handles slider濃度.ValueChanged
         If Not Me.IsLoaded Then Exit Sub
         Select Case 種別
             Case "年周"
