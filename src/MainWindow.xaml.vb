@@ -884,7 +884,7 @@ Partial Public Class MainWindow
             全面化層isOpen = True
         End If
         With 全面化層
-            .Mwindow = Me
+            .MainWindow = Me
             .Top = Top
             .Left = Left
             .Width = _基本直径
@@ -1005,7 +1005,7 @@ Partial Public Class MainWindow
                 End If
                 .Left = Left + screenPos.X
                 .Top = Top + screenPos.Y
-                .MW = Me
+                .MainWindow = Me
             End With
 
         End If

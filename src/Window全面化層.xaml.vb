@@ -4,10 +4,10 @@ Imports System.Windows.Input
 
 ''' <summary>
 ''' Full-screen overlay where the mouse distance from 中心位置 sets 半径. Closing hands 半径 back to
-''' Mwindow, so Mwindow must be set before the window closes.
+''' MainWindow, so MainWindow must be set before the window closes.
 ''' </summary>
 Public Class Window全面化層
-    Public Mwindow As MainWindow
+    Public MainWindow As MainWindow
     Public screen中心位置 As Point
     Public 中心位置 As Point
     Public 半径 As Double
@@ -38,7 +38,7 @@ Public Class Window全面化層
     Private Sub Window全面化層_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         dispatcherTimer.Stop()
         Me.Cursor = Cursors.Arrow
-        Me.Mwindow.WhenClose全面化層(Me.半径)
+        Me.MainWindow.WhenClose全面化層(Me.半径)
     End Sub
     Private Sub dispatcherTimer_Tick(sender As Object, e As EventArgs)
         If Me.WindowState <> WindowState.Maximized Then Exit Sub

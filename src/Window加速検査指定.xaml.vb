@@ -1,7 +1,7 @@
 Imports System.Windows
 
 Public Class Window加速検査指定
-    Public MW As MainWindow
+    Public MainWindow As MainWindow
     Private A As String
     Public Sub New()
         ' この呼び出しはデザイナーで必要です。
@@ -12,17 +12,17 @@ Public Class Window加速検査指定
 
     Private Sub Window_Loaded(sender As Object, e As RoutedEventArgs)
         DP日付.SelectedDate = Now()
-        初期設定(MW.Debug加速種別, MW.Debug加速倍率)
-        MW.Debug指令("始")
-        MW.Debug指令("更")
+        初期設定(MainWindow.Debug加速種別, MainWindow.Debug加速倍率)
+        MainWindow.Debug指令("始")
+        MainWindow.Debug指令("更")
         停止()
     End Sub
 
     Private Sub Window加速検査指定_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         My.Settings.Save()
-        MW.Debug指令("終")
-        MW.表示リセット()
-        MW.Window加速検査指定isOpen = False
+        MainWindow.Debug指令("終")
+        MainWindow.表示リセット()
+        MainWindow.Window加速検査指定isOpen = False
     End Sub
 
     Public Sub 初期設定(加速種別 As String, 加速倍率 As Integer)
@@ -34,9 +34,9 @@ Public Class Window加速検査指定
     End Sub
 
     Private Sub ComboBox加速種別_DropDownClosed(sender As Object, e As EventArgs) Handles ComboBox加速種別.DropDownClosed
-        MW.Debug加速種別 = ComboBox加速種別.Text
-        MW.Debug加速倍率 = Val(comboBox加速倍率.Text)
-        MW.Debug指令("更")
+        MainWindow.Debug加速種別 = ComboBox加速種別.Text
+        MainWindow.Debug加速倍率 = Val(comboBox加速倍率.Text)
+        MainWindow.Debug指令("更")
     End Sub
 
     Private Sub comboBox加速倍率_DropDownClosed(sender As Object, e As EventArgs) Handles comboBox加速倍率.DropDownClosed
@@ -44,17 +44,17 @@ Public Class Window加速検査指定
         ' the slider clamps to 1..1000, so "5000" becomes 1000 and non-numeric text (Val gives 0)
         ' becomes 1.
         slider加速.Value = Val(comboBox加速倍率.Text)
-        MW.Debug加速倍率 = slider加速.Value
+        MainWindow.Debug加速倍率 = slider加速.Value
     End Sub
 
     Private Sub slider加速_ValueChanged(sender As Object, e As RoutedPropertyChangedEventArgs(Of Double)) Handles slider加速.ValueChanged
-        ' Changes made before the window has loaded are not passed to MW.
+        ' Changes made before the window has loaded are not passed to MainWindow.
         If Me.IsLoaded = True Then
             ' Converting the Double rounds half to even, so 2.5 gives 2.
             Dim 小計値 As Integer = slider加速.Value
             comboBox加速倍率.Text = 小計値.ToString
-            MW.Debug加速倍率 = 小計値
-            MW.Debug指令("更")
+            MainWindow.Debug加速倍率 = 小計値
+            MainWindow.Debug指令("更")
         End If
     End Sub
 
@@ -63,7 +63,7 @@ Public Class Window加速検査指定
     End Sub
 
     Private Sub 停止()
-        MW.Debug指令("止")
+        MainWindow.Debug指令("止")
         コマ送りボタン表示(Visibility.Visible)
     End Sub
 
@@ -85,7 +85,7 @@ Public Class Window加速検査指定
     End Sub
 
     Private Sub 早送り()
-        MW.Debug指令("▶")
+        MainWindow.Debug指令("▶")
         コマ送りボタン表示(Visibility.Hidden)
         ' The opposite direction stays available while playing, so direction can switch without
         ' stopping.
@@ -98,7 +98,7 @@ Public Class Window加速検査指定
     End Sub
 
     Private Sub 巻き戻し()
-        MW.Debug指令("◀")
+        MainWindow.Debug指令("◀")
         コマ送りボタン表示(Visibility.Hidden)
         button_Go.Visibility = Visibility.Visible
     End Sub
@@ -124,10 +124,10 @@ Public Class Window加速検査指定
     End Sub
 
     Private Sub 次へ()
-        MW.Debug指令("次")
+        MainWindow.Debug指令("次")
     End Sub
     Private Sub 前へ()
-        MW.Debug指令("前")
+        MainWindow.Debug指令("前")
     End Sub
 
     Private Sub Window_KeyDown(sender As Object, e As Input.KeyEventArgs)
@@ -166,7 +166,7 @@ Public Class Window加速検査指定
         選択日付 = DP日付.SelectedDate.Value
 
         ' In the format, "/" becomes the current culture's date separator.
-        MW.Debug指令("日" & 選択日付.ToString("yyyy/MM/dd"))
+        MainWindow.Debug指令("日" & 選択日付.ToString("yyyy/MM/dd"))
     End Sub
 
 End Class
