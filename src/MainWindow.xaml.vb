@@ -637,8 +637,8 @@ Partial Public Class MainWindow
             ' One turn per week, advancing each hour. 曜日開始角 is in clock hours, so 3 adds a quarter
             ' turn. Example: Wednesday (3) at 12:00 gives 3.5 / 7 = 0.5.
             Dim 角率 = (dw + (h / 24)) / 7
-            Dim 角4度率 As Single = My.Settings.曜日開始角 / 12
-            Dim pos As New 円位置指定(_基本直径, 角率 + 角4度率, My.Settings.曜円位置, 曜日text.Width)
+            Dim 開始角率 As Single = My.Settings.曜日開始角 / 12
+            Dim pos As New 円位置指定(_基本直径, 角率 + 開始角率, My.Settings.曜円位置, 曜日text.Width)
             Canvas.SetLeft(曜日text, pos.X)
             Canvas.SetTop(曜日text, pos.Y)
         End If
@@ -672,14 +672,14 @@ Partial Public Class MainWindow
             ' Elapsed hours of the year over the hours in this year, which has 365 or 366 days
             ' going by the DayOfYear of 31 December. Example: 1 March 00:00 in a non-leap year
             ' gives 59×24 / (365×24) ≈ 0.162.
-            Dim 目下 = New Date(現在時間.Year, 12, 31)
-            Dim 今年の総日照 = 目下.DayOfYear
+            Dim 大晦日 = New Date(現在時間.Year, 12, 31)
+            Dim 今年の日数 = 大晦日.DayOfYear
             Dim 現在のdayHour = CDbl((現在時間.DayOfYear - 1) * 24) + 現在時間.Hour
 
-            Dim 角率 = 現在のdayHour / (今年の総日照 * 24)
+            Dim 角率 = 現在のdayHour / (今年の日数 * 24)
             ' Start angle in clock hours, as for the weekday ring.
-            Dim 角4度率 As Double = My.Settings.年周開始角 / 12
-            Dim pos As New 円位置指定(_基本直径, 角率 + 角4度率, My.Settings.年周円位置, 年周回円.Width)
+            Dim 開始角率 As Double = My.Settings.年周開始角 / 12
+            Dim pos As New 円位置指定(_基本直径, 角率 + 開始角率, My.Settings.年周円位置, 年周回円.Width)
             Canvas.SetLeft(年周回円, pos.X)
             Canvas.SetTop(年周回円, pos.Y)
         End If
@@ -703,8 +703,8 @@ Partial Public Class MainWindow
                 If 年齢種別.Contains("年") Then 年 *= 365.25
                 年齢率 = 生存期間.TotalDays / 年
             End If
-            Dim 角4度率 As Double = My.Settings.年齢開始角 / 12
-            Dim pos As New 円位置指定(_基本直径, 年齢率 + 角4度率, My.Settings.年齢位置, 年齢.Width)
+            Dim 開始角率 As Double = My.Settings.年齢開始角 / 12
+            Dim pos As New 円位置指定(_基本直径, 年齢率 + 開始角率, My.Settings.年齢位置, 年齢.Width)
             Canvas.SetLeft(年齢, pos.X)
             Canvas.SetTop(年齢, pos.Y)
         End If

@@ -92,8 +92,8 @@ Public Class Window全面化層
         Dim y As Integer = p.Y - Me.中心位置.Y
         ' Arguments are swapped for Y-down screen axes. Straight right of centre gives 0 and
         ' straight below gives 90.
-        Dim kaku As Double = 90.0 - Math.Atan2(x, y) * 180.0 / Math.PI
-        Me.カーソル角度.Angle = kaku
+        Dim 角度 As Double = 90.0 - Math.Atan2(x, y) * 180.0 / Math.PI
+        Me.カーソル角度.Angle = 角度
     End Sub
 
     Private Sub Window全面化層_SizeChanged(sender As Object, e As SizeChangedEventArgs) Handles Me.SizeChanged

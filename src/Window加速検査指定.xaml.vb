@@ -51,9 +51,9 @@ Public Class Window加速検査指定
         ' Changes made before the window has loaded are not passed to MainWindow.
         If Me.IsLoaded = True Then
             ' Converting the Double rounds half to even, so 2.5 gives 2.
-            Dim 小計値 As Integer = slider加速.Value
-            comboBox加速倍率.Text = 小計値.ToString
-            MainWindow.Debug加速倍率 = 小計値
+            Dim 倍率 As Integer = slider加速.Value
+            comboBox加速倍率.Text = 倍率.ToString
+            MainWindow.Debug加速倍率 = 倍率
             MainWindow.Debug指令("更")
         End If
     End Sub

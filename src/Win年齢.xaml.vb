@@ -90,8 +90,8 @@ Public Class Win年齢
       Case "年"
         進捗率 = 年齢 / 分母
       Case "日"
-        Dim 足し算 As Nullable(Of TimeSpan) = 現在 - 誕生日.SelectedDate
-        進捗率 = 足し算.Value.TotalDays / 分母
+        Dim 生存期間 As Nullable(Of TimeSpan) = 現在 - 誕生日.SelectedDate
+        進捗率 = 生存期間.Value.TotalDays / 分母
       Case Else
         '''ありえない
     End Select

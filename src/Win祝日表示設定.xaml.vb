@@ -46,8 +46,7 @@ Public Class Win祝日表示設定
     End Sub
 
     Private Sub button色_Click(sender As Object, e As RoutedEventArgs) Handles button色.Click
-        Dim color = New Win色入力
-        With color
+        With New Win色入力
             .Title = "祝日文字色"
             .Owner = Me
             .初期色 = StringToColor(My.Settings.祝日色)
