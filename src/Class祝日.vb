@@ -61,13 +61,8 @@ Public Class Class祝日
         ' Writes columns 0 to 6 in table order, tab-separated with CRLF after each row, the same
         ' layout table読み込み reads back.
         For Each row In Tbl.Rows
-            Dim s As String
             For j As Integer = 0 To 6
-                If j = 1 Or j = 6 Then
-                    s = row(j).ToString
-                Else
-                    s = row(j).ToString
-                End If
+                Dim s As String = row(j).ToString
                 If j > 0 Then
                     stb.Append(vbTab)
                 End If
@@ -112,8 +107,7 @@ Public Class Class祝日
         Dim doy As Integer = ymd.DayOfYear - 1
         ' The year is rebuilt only when it changes. Edits to Ds are not seen until another year is
         ' requested, and alternating between two years rebuilds on every call.
-        If y = 設定年 Then
-        Else
+        If y <> 設定年 Then
             年間祭日設定(y)
         End If
 

@@ -422,7 +422,7 @@ Partial Public Class MainWindow
         Sizeを変更する()
     End Sub
 
-    Private Function getVisibility(visible As Boolean) As Integer
+    Private Function getVisibility(visible As Boolean) As Visibility
         If visible Then
             Return Visibility.Visible
         Else
@@ -608,13 +608,11 @@ Partial Public Class MainWindow
         End If
         太陽色.Color = tC
 
-        Dim 日出AM30分 = 日出日没.日出
-        日出AM30分 = 日出AM30分.AddMinutes(30)
-        Dim 日没PM30分 = 日出日没.日没
-        日没PM30分 = 日没PM30分.AddMinutes(-30)
+        Dim 日出30分後 = 日出日没.日出.AddMinutes(30)
+        Dim 日没30分前 = 日出日没.日没.AddMinutes(-30)
         ' The glow uses the smaller offset 0.9 from the start of civil twilight to 30 minutes
         ' after sunrise, and from 30 minutes before sunset to the end of civil twilight.
-        If (((現在時間 >= 日出日没.市民薄明始まり) AndAlso (現在時間 < 日出AM30分)) OrElse (((現在時間 > 日没PM30分)) AndAlso (現在時間 < 日出日没.市民薄明終わり))) Then
+        If (((現在時間 >= 日出日没.市民薄明始まり) AndAlso (現在時間 < 日出30分後)) OrElse (((現在時間 > 日没30分前)) AndAlso (現在時間 < 日出日没.市民薄明終わり))) Then
             太陽色.Offset = 0.9
         Else
             太陽色.Offset = 0.99
@@ -732,7 +730,7 @@ Partial Public Class MainWindow
         Canvas.SetLeft(大円, 係数 * 2)
         Canvas.SetTop(大円, 係数 * 2)
         大円.Width = 係数 * 96
-        大円.Height = _大円.Width
+        大円.Height = 大円.Width
 
         Canvas.SetLeft(日付text, 0)
         Canvas.SetTop(日付text, 係数 * My.Settings.日付位置率)

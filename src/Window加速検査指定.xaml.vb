@@ -2,7 +2,6 @@ Imports System.Windows
 
 Public Class Window加速検査指定
     Public MainWindow As MainWindow
-    Private A As String
     Public Sub New()
         ' この呼び出しはデザイナーで必要です。
         InitializeComponent()

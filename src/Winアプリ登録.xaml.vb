@@ -17,7 +17,6 @@ Public Class Winアプリ登録
     Private Sub comboSet()
         Dim directoryName As String = My.Application.Info.DirectoryPath
 
-        Dim s As String = My.Application.Info.AssemblyName & ".exe"
         ' Mid is 1-based and this also skips the separator. With "C:\App" (6), 8 turns
         ' "C:\App\x.exe" into "x.exe".
         Dim l As Integer = Len(directoryName) + 2
@@ -26,8 +25,7 @@ Public Class Winアプリ登録
             For Each f In IO.Directory.GetFiles(directoryName, "*.exe", IO.SearchOption.AllDirectories)
                 Dim fn As String = System.IO.Path.GetFileNameWithoutExtension(f)
                 ' Skips this program's own exe name in every subfolder.
-                If fn = My.Application.Info.AssemblyName Then
-                Else
+                If fn <> My.Application.Info.AssemblyName Then
                     .Items.Add(Mid(f, l))
                 End If
             Next

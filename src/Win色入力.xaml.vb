@@ -168,7 +168,7 @@ Public Class Win色入力
         値 = Math.Min(値, 範囲最大)
         ' Hue is clamped at 0 and 360 rather than wrapping. This assignment fires ValueChanged,
         ' which does the refresh.
-        slider.Value = CType(値, Double)
+        slider.Value = 値
     End Sub
 
     Private Sub textBlockRGB表記_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.MouseButtonEventArgs) Handles textBlockRGB表記.MouseDown
